@@ -214,6 +214,7 @@ Partial Public Class Form1
                 ' SelectedRtf replaces whatever is selected in the display. Text is appended only
                 ' because the previous call left the caret at the end.
                 RichTextBox_Display.SelectedRtf = StringToAdd.SelectedRtf
+                StringToAdd.Dispose()
                 ' Moves the caret past the new text so the next SelectedRtf call appends instead
                 ' of overwriting.
                 RichTextBox_Display.SelectionStart = RichTextBox_Display.Text.Length
@@ -256,8 +257,9 @@ Partial Public Class Form1
     ''' If baud is above 8000 and PICkitSerial is set for 2 stop bits the communication might be unreliable. See datasheet for details.
     ''' </remarks>
     Private Sub Button_Set_Baud_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Set_Baud.Click
-        ' A non-numeric entry, or one outside 0 to 65535, throws here before the range check runs.
-        Dim baud As UShort = Convert.ToUInt16(TextBox_Baud.Text)
+        ' A non-numeric entry, or one outside 0 to 65535, leaves baud at 0, so the range check refuses it.
+        Dim baud As UShort
+        UShort.TryParse(TextBox_Baud.Text, baud)
         
         'see datasheet for upper limit of baud
         If baud < 20001 And baud > 999 Then
@@ -295,9 +297,13 @@ Partial Public Class Form1
     ''' to report the status of the communications.
     ''' </remarks>
     Private Sub Button_Set_Timeout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Set_Timeout.Click
-        ' The parse limits the timeout to 0 to 65535 ms. Other text throws before anything is
+        ' The parse limits the timeout to 0 to 65535 ms. Other text is refused before anything is
         ' sent.
-        Dim timeout As Integer = Convert.ToUInt16(TextBox_Timeout.Text)
+        Dim timeout As UShort
+        If Not UShort.TryParse(TextBox_Timeout.Text, timeout) Then
+            UpdateTextBox("Timeout must be between 0 and 65535 ms - Timeout not updated." & vbCrLf, Color.Red)
+            Exit Sub
+        End If
 
         If LIN.Set_OnReceive_Timeout(timeout) Then
             UpdateTextBox("OnReceive Timeout updated" & vbCrLf, Color.Blue)
@@ -329,8 +335,12 @@ Partial Public Class Form1
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub Button_Send_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Send.Click
-        ' Master ID must parse as 0 to 255. Other text throws before transmitting.
-        Dim MasterID As Byte = Convert.ToByte(TextBox_Master_ID.Text)
+        ' Master ID must parse as 0 to 255. Other text is refused before transmitting.
+        Dim MasterID As Byte
+        If Not Byte.TryParse(TextBox_Master_ID.Text, MasterID) Then
+            UpdateTextBox("Master ID must be between 0 and 255 - Transmit command not sent." & vbCrLf, Color.Red)
+            Exit Sub
+        End If
         ' Declares ten bytes, indices 0 to 9.
         Dim DataByte(9) As Byte
         ' With a length of zero the buffer contents are not used as payload.
