@@ -10,7 +10,7 @@ Imports PICkitS
 ''' </remarks>
 Partial Public Class Form1
 
-    Private DisplayResultsLock As New DataObject 'Used to lock the display textbox.
+    Private DisplayResultsLock As New Object 'Used to lock the display textbox.
     ''' <summary>
     ''' Assigning an instance to this WithEvents field attaches every method marked Handles
     ''' LinEvents. Setting it to Nothing detaches them.
