@@ -108,10 +108,9 @@ Partial Public Class Form1
         End If
 
         'Register the events from the LIN class
-        Dim LinInstance As New LIN
         ' Events are attached even if initialization or configuration failed, so the handlers are
         ' live either way.
-        RegisterEvents(LinInstance)
+        RegisterEvents(New LIN)
     End Sub
 
     ''' <summary>
